@@ -113,8 +113,7 @@ Public Class Google4
         ya = CInt(Int(yy + intga * Int(ma / 7)))
         ya = CInt(-1 * Int((Int(ya / 100) + 1) * 3 / 4))
         yb = CInt(yb + Int(275 * mm / 9) + dd + z * ya)
-        yb = CInt(yb + 1721027 + 2 * z + 367 * yy - 0.5)
-        yb = CInt(Int(yb + hr / 24))
+        yb = CInt(Int(yb + 1721027 + 2 * z + 367 * yy - 0.5 + hr / 24))
 
         Return yb
     End Function

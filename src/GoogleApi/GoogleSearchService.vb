@@ -18,7 +18,12 @@ Namespace GoogleApi
 		''' <remarks/>
 		Public Sub New()
 			MyBase.New
-			Me.Url = "http://api.google.com/search/beta2"
+			Dim urlSetting As String = System.Configuration.ConfigurationManager.AppSettings("wd02m.GoogleApi.GoogleSearchService")
+			If Not urlSetting Is Nothing Then
+				Me.Url = urlSetting
+			Else
+				Me.Url = "http://api.google.com/search/beta2"
+			End If
 		End Sub
 
 		''' <remarks/>

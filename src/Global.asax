@@ -1,0 +1,1 @@
+<%@ Application Inherits="wd02m.Global" %>
