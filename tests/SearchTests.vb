@@ -16,6 +16,7 @@ Public Class SearchTests
         Dim service As New GoogleSearchService()
         ConfigurationManager.AppSettings.Set("wd02m.GoogleApi.GoogleSearchService", url)
     End Sub
+
     <Fact> Public Sub G2jGivesEachDayItsJulianDayNumber()
         Dim page As New Google4()
         Assert.Equal(2451545, page.g2j(2000, 1, 1, 12, 0, 0))
