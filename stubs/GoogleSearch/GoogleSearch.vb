@@ -38,8 +38,7 @@ Namespace GoogleSearch
             Dim matched As New Regex(String.Join("|", words.OrderByDescending(Function(word) word.Length)), RegexOptions.IgnoreCase)
             Dim hits As List(Of DataRow) = Pages().Cast(Of DataRow)().Where(Function(page) words.Count > 0 _
                 AndAlso words.All(Function(word) Regex.IsMatch(page("title") & " " & page("snippet"), word, RegexOptions.IgnoreCase)) _
-                AndAlso Date.Parse(page("date")).Subtract(#1/1/2000#).Days + 2451545 >= first _
-                AndAlso Date.Parse(page("date")).Subtract(#1/1/2000#).Days + 2451545 <= last _
+                AndAlso JulianDay(page("date")) >= first AndAlso JulianDay(page("date")) <= last _
                 AndAlso (String.IsNullOrEmpty(lr) OrElse lr = "lang_" & page("lang"))).ToList()
             Dim found As ResultElement() = hits.Skip(start).Take(maxResults).Select(Function(page) New ResultElement With {
                 .title = matched.Replace(page("title"), "<b>$0</b>"), .snippet = matched.Replace(page("snippet"), "<b>$0</b>"), .URL = page("url")}).ToArray()
@@ -72,6 +71,11 @@ Namespace GoogleSearch
                 End If
             Next
             Return If(changed, String.Join(" ", words), Nothing)
+        End Function
+
+        ' The Julian day number of a date: 2451545 is 2000-01-01.
+        Private Shared Function JulianDay(ByVal day As String) As Integer
+            Return Date.Parse(day).Subtract(#1/1/2000#).Days + 2451545
         End Function
 
         Private Shared Function Distance(ByVal a As String, ByVal b As String) As Integer
