@@ -30,18 +30,18 @@ Public Class Google4
         
         Dim julianToday As Integer
         Dim rangeDays As Integer
-        Dim today As String
-        Dim yesterday As String
+        Dim startDay As String
+        Dim endDay As String
         ActiveForm = Form2
 
 
         '日付け指定
         rangeDays = Integer.Parse(range)
         julianToday = g2j(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, DateTime.Now.Hour, DateTime.Now.Minute, DateTime.Now.Second)
-        today = (julianToday - rangeDays).ToString
-        yesterday = julianToday.ToString
+        startDay = (julianToday - rangeDays).ToString
+        endDay = julianToday.ToString
 
-        dat = dat + " daterange:" + today + "-" + yesterday
+        dat = dat + " daterange:" + startDay + "-" + endDay
 
         'Google検索 : キー設定, キーワード, スタート, 検索結果, フィルター, ドメイン, セーフサーチ, 言語, encode, outputencode
         mdvResults = wd02m.GoogleServices.Google.GoogleSearch(dat, "YOUR_GOOGLE_API_KEY", 0, 10, True, "", False, "lang_ja")
