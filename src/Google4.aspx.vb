@@ -25,7 +25,7 @@ Public Class Google4
 
     Private Sub cmdSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
 
-        Dim dat As String = txtQueryTerm.Text
+        Dim query As String = txtQueryTerm.Text
         Dim range As String = lstDate.Selection.Value
         
         Dim julianToday As Integer
@@ -41,10 +41,10 @@ Public Class Google4
         startDay = (julianToday - rangeDays).ToString
         endDay = julianToday.ToString
 
-        dat = dat + " daterange:" + startDay + "-" + endDay
+        query = query + " daterange:" + startDay + "-" + endDay
 
         'Google検索 : キー設定, キーワード, スタート, 検索結果, フィルター, ドメイン, セーフサーチ, 言語, encode, outputencode
-        mdvResults = wd02m.GoogleServices.Google.GoogleSearch(dat, "YOUR_GOOGLE_API_KEY", 0, 10, True, "", False, "lang_ja")
+        mdvResults = wd02m.GoogleServices.Google.GoogleSearch(query, "YOUR_GOOGLE_API_KEY", 0, 10, True, "", False, "lang_ja")
         Session("GoogeResults") = mdvResults
         lstResult.DataSource = mdvResults
         lstResult.DataBind()
