@@ -26,7 +26,6 @@ Public Class Google4
     Private Sub cmdSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSearch.Click
 
         Dim query As String = txtQueryTerm.Text
-        Dim range As String = lstDate.Selection.Value
         
         Dim julianToday As Integer
         Dim rangeDays As Integer
@@ -36,7 +35,7 @@ Public Class Google4
 
 
         '日付け指定
-        rangeDays = Integer.Parse(range)
+        rangeDays = Integer.Parse(lstDate.Selection.Value)
         julianToday = g2j(DateTime.Now.Year, DateTime.Now.Month, DateTime.Now.Day, DateTime.Now.Hour, DateTime.Now.Minute, DateTime.Now.Second)
         startDay = (julianToday - rangeDays).ToString
         endDay = julianToday.ToString
