@@ -100,16 +100,16 @@ Public Class Google4
         End If
 
         yb = CInt(-1 * Int(7 * (Int((mm + 9) / 12) + yy) / 4))
-        Dim intga As Integer = 1
+        Dim sign As Integer = 1
         If mm - 9 < 0 Then
-            intga = -1
+            sign = -1
         End If
         'Int(mm - 9) = Int(abs((mm - 9)))とは異なる
         ma = mm - 9
         If ma < 0 Then
             ma = ma * -1
         End If
-        ya = CInt(Int(yy + intga * Int(ma / 7)))
+        ya = CInt(Int(yy + sign * Int(ma / 7)))
         ya = CInt(-1 * Int((Int(ya / 100) + 1) * 3 / 4))
         yb = CInt(yb + Int(275 * mm / 9) + dd + z * ya)
         yb = CInt(Int(yb + 1721027 + 2 * z + 367 * yy - 0.5 + hr / 24))
